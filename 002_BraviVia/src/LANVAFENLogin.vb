@@ -408,6 +408,18 @@ Partial Public Class LANVAFENLogin
         End If
     End Sub
 
+    Private Sub AxWebBrowser1_DownloadComplete(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.Label_Message.Visible = False
+        Me.ProgressBar1.Value = Me.ProgressBar1.Minimum
+        Me.AxWebBrowser1.Cursor = Cursors.Default
+        ' The login page's submit button sends the form's login and password to the service.
+        Dim button As Object = Me.AxWebBrowser1.Document.getElementById("submit")
+        If Not button Is Nothing Then
+            submitLoginFormButton = CType(button, HTMLInputElementClass)
+            AddHandler submitLoginFormButton.HTMLButtonElementEvents_Event_onclick, AddressOf submitLoginFormButton_HTMLButtonElementEvents_Event_onclick
+        End If
+    End Sub
+
 #End Region
 
 #Region " Error log form resizing "
