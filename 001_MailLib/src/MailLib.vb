@@ -394,6 +394,7 @@ Public Class smartEmail
                 Case MailLib.MailMethod.Dundas
                     mailerObject = New methods.DundasMail
                     mailerObject.FromName = data.fromName
+                    mailerObject.DnsServers = data.DNSServers
                 Case MailLib.MailMethod.CDO
                     mailerObject = New methods.CDOMail
                     mailerObject.SmtpServer = data.SmtpServer
@@ -1089,6 +1090,7 @@ Namespace methods
             theMessage.Subject = _subject
             theMessage.From = _from
             theMessage.Priority = _Priority
+            Web.Mail.SmtpMail.SmtpServer = _SmtpServer
             Try
                 ' Example: with five recipients and a failure on the third, the first two messages
                 ' are already sent and the last two are not. successfullySentTo is not raised, and

@@ -9,10 +9,10 @@ Imports System.Data.Odbc
 ''' </summary>
 Public Class ODBCInfo
 
-    Private Declare Function SQLAllocEnv Lib "ODBC32.DLL" (ByRef env As Int32) As Short
-    Private Declare Function SQLFreeHandle Lib "odbc32.dll" (ByVal handleType As Int16, ByVal Handle As Int32) As Int16
-    Private Declare Function SQLDataSources Lib "ODBC32.DLL" (ByVal WindowHandle As Int32, ByVal Direction As Int16, ByVal DSNBuffer As String, ByVal DSNBufferLength As Int16, ByRef DSNLength As Int16, ByVal DESCBuffer As String, ByVal DESCBufferLength As Int16, ByRef DESCLength As Int16) As Int16
-    Private Declare Function SQLGetDiagRec Lib "odbc32.dll" (ByVal iHType As Int16, ByVal lHInput As Int32, ByVal iRecNumber As Int16, ByVal szSQLState As String, ByRef iNativeError As Int32, ByVal strMessageText As String, ByVal ByValiBufferLength As Int16, ByRef iTextLength As Int16) As Int16
+    Private Declare Function SQLAllocEnv Lib "ODBC32.DLL" (ByRef env As IntPtr) As Short
+    Private Declare Function SQLFreeHandle Lib "odbc32.dll" (ByVal handleType As Int16, ByVal Handle As IntPtr) As Int16
+    Private Declare Function SQLDataSources Lib "ODBC32.DLL" (ByVal WindowHandle As IntPtr, ByVal Direction As Int16, ByVal DSNBuffer As String, ByVal DSNBufferLength As Int16, ByRef DSNLength As Int16, ByVal DESCBuffer As String, ByVal DESCBufferLength As Int16, ByRef DESCLength As Int16) As Int16
+    Private Declare Function SQLGetDiagRec Lib "odbc32.dll" (ByVal iHType As Int16, ByVal lHInput As IntPtr, ByVal iRecNumber As Int16, ByVal szSQLState As String, ByRef iNativeError As Int32, ByVal strMessageText As String, ByVal ByValiBufferLength As Int16, ByRef iTextLength As Int16) As Int16
 
     Private Const SQL_BUFFER_SIZE As Int16 = 1024
     Private Const SQL_FETCH_NEXT As Int16 = 1
@@ -56,7 +56,7 @@ Public Class ODBCInfo
         Dim SourceDescLength As Short = SQL_BUFFER_SIZE
         Dim SourceDescOut As Short
 
-        Dim Env, RetVal, Direction As Int32
+        Dim Env As IntPtr, RetVal, Direction As Int32
         ' The first call uses the chosen FETCH_FIRST direction, and later calls use FETCH_NEXT to
         ' continue that same enumeration.
         Dim ProcessStart As Boolean = True
@@ -286,13 +286,15 @@ Public Class ODBCInfo
     ''' Throws with the first diagnostic message when the code is neither plain success nor has no
     ''' diagnostics, and otherwise returns normally.
     ''' </summary>
-    Private Shared Function ProcessODBCError(ByVal Env As Int32, ByVal RetVal As Short) As Boolean
+    Private Shared Function ProcessODBCError(ByVal Env As IntPtr, ByVal RetVal As Short) As Boolean
         Dim ErrLen As Integer
         Dim NativeError As Long
         Dim Err, SqlState As String
 
         ' The message buffer is 128 characters, so longer diagnostics are cut short.
         Err = Space(128)
+        ' The state buffer holds five characters and the terminator; a missing buffer fails on Mono.
+        SqlState = Space(6)
 
         If RetVal <> SQL_SUCCESS And RetVal <> SQL_SUCCESS_WITH_INFO Then
             ' Handle type 1 is SQL_HANDLE_ENV, and only diagnostic record 1 is read.
