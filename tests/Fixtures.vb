@@ -12,6 +12,7 @@ Imports System.Threading
 Module Fixtures
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "batchmailer-tests")
     Public ReadOnly ListFile As String = Path.Combine(Folder, "list.db")
+    Public ReadOnly Dsn As String = "testlist"
 
     Sub New()
         Directory.CreateDirectory(Folder)
@@ -29,7 +30,7 @@ Module Fixtures
             Next
         End Using
         Dim ini As String = Path.Combine(Folder, "odbc.ini")
-        File.WriteAllText(ini, "[testlist]" & vbLf & "Description=test list" & vbLf & "Driver=SQLite3" & vbLf & "Database=" & ListFile & vbLf)
+        File.WriteAllText(ini, "[" & Dsn & "]" & vbLf & "Description=test list" & vbLf & "Driver=SQLite3" & vbLf & "Database=" & ListFile & vbLf)
         Environment.SetEnvironmentVariable("ODBCINI", ini)
     End Sub
 

@@ -63,3 +63,109 @@ Public Class LibraryTests
         Assert.Contains("Error during sending email", failure)
     End Sub
 End Class
+
+''' <summary>The login control and the copy protection under it, in a host that is not a product.</summary>
+Public Class LoginTests
+
+    Private Function newLogin() As BraviVia.LANVAFENLogin
+        Dim basics As New BraviVia.LANVAFENLogin_basics
+        basics.Company_name = "tests"
+        basics.Product_name = "tests"
+        Dim login As New BraviVia.LANVAFENLogin(basics)
+        login.CreateControl()
+        Return login
+    End Function
+
+    Private Function events(ByVal login As BraviVia.LANVAFENLogin) As String()
+        Return login.tableEvents.Rows.Cast(Of DataRow)().Select(Function(r) r("Event").ToString).ToArray
+    End Function
+
+    <Fact>
+    Public Sub TheCopyProtectionAlertsAndExitsInAnotherHost()
+        Person.Run(Sub()
+                       Dim control As New BraviVia.LANVAFENControlBase
+                       Assert.Equal(2, Person.MessageBoxes.Count)
+                       Assert.Contains("Fraud alert! Application will be closed", Person.MessageBoxes(0))
+                       Assert.Equal(2, Person.ExitCalls)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LoginWithoutStoredDataShowsTheLoginScreen()
+        Person.Run(Sub()
+                       IO.File.Delete("html.xml")
+                       Dim login As BraviVia.LANVAFENLogin = newLogin()
+                       login.login()
+                       Assert.Equal(New String() {"No stored data found"}, events(login))
+                       Assert.Equal("", login.AxWebBrowser1.Document.body.innerHTML)
+                       Assert.False(login.Label_Message.Visible)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LoginWithUnreadableStoredDataLogsTheErrorAndGoesOffline()
+        Person.Run(Sub()
+                       IO.File.WriteAllText("html.xml", "not a registration")
+                       Try
+                           Dim login As BraviVia.LANVAFENLogin = newLogin()
+                           login.login()
+                           Dim logged As String() = events(login)
+                           Assert.StartsWith("ERROR: ", logged(0))
+                           Assert.Contains("Finished offline routine", logged)
+                           Assert.Contains("ERROR: Configuration is not ready", logged)
+                           Assert.True(login.hasErrors)
+                           Assert.False(login.loginConfirmed)
+                       Finally
+                           IO.File.Delete("html.xml")
+                       End Try
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheActivityLogShowsAndHides()
+        Person.Run(Sub()
+                       IO.File.Delete("html.xml")
+                       Dim basics As New BraviVia.LANVAFENLogin_basics
+                       Dim login As New BraviVia.LANVAFENLogin(basics)
+                       Dim host As New Form
+                       host.Controls.Add(login)
+                       login.login()
+                       host.Show()
+                       Dim toggle As Button = Person.Find(Of Button)(login.DataGrid_Errors)
+                       toggle.PerformClick()
+                       Assert.Equal(104, login.DataGrid_Errors.Height)
+                       Assert.Equal("Hide", toggle.Text)
+                       toggle.PerformClick()
+                       Assert.Equal(22, login.DataGrid_Errors.Height)
+                       host.Close()
+                   End Sub)
+    End Sub
+End Class
+
+Public Class OdbcInfoTests
+
+    <Fact>
+    Public Sub ListsTheDsnsOfTheOdbcIni()
+        Dim list As DataTable = New BatchSendersControls.ODBCInfo().GetDsnList(BatchSendersControls.ODBCInfo.DsnTypes.All)
+        Assert.Contains(list.Rows.Cast(Of DataRow)(), Function(r) r("Name").ToString = Fixtures.Dsn And r("Description").ToString = "SQLite3")
+    End Sub
+
+    <Fact>
+    Public Sub ListsTheUserTablesOfADsn()
+        Dim connection As New ADODB.Connection
+        connection.ConnectionString = "dsn=" & Fixtures.Dsn
+        Dim tables As DataTable = BatchSendersControls.ODBCInfo.GetTableList(connection, BatchSendersControls.ODBCInfo.TableTypes.User)
+        connection.Close()
+        Assert.Equal(New String() {"people"}, tables.Rows.Cast(Of DataRow)().Select(Function(r) r("TABLE_NAME").ToString).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub ColumnDescriptionsRefuseOtherDrivers()
+        Dim info As New BatchSendersControls.ODBCInfo
+        Using connection As New Data.Odbc.OdbcConnection("dsn=" & Fixtures.Dsn)
+            connection.Open()
+            Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() info.GetColumnDescriptions(connection, "people"))
+            Assert.StartsWith("Invalid Driver", ex.Message)
+        End Using
+    End Sub
+End Class

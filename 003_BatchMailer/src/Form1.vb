@@ -142,6 +142,8 @@ Public Class Form1
         If Not e.Row.IsNull(e.Column) Then
             Dim v1 As String = DataTable_RowData.Columns(e.Row.Item(e.Column).ToString).ColumnName
             DataTable_RowData.Columns(e.Row.Item(e.Column).ToString).ColumnName = e.ProposedValue.ToString
+            Me.BatchMailer1.removeReplacementField(v1)
+            Me.BatchMailer1.addReplacementField(e.ProposedValue.ToString, False)
         End If
     End Sub
 #End Region
