@@ -32,6 +32,9 @@ Partial Class Form1
     Friend WithEvents DataTable_Settings As System.Data.DataTable
     Friend WithEvents DataColumn5 As System.Data.DataColumn
     Friend WithEvents DataColumn6 As System.Data.DataColumn
+    Friend WithEvents DataTable_Replacements As System.Data.DataTable
+    Friend WithEvents DataColumn7 As System.Data.DataColumn
+    Friend WithEvents DataColumn8 As System.Data.DataColumn
     Friend WithEvents DataGrid_ColumnNames As System.Windows.Forms.DataGrid
     Friend WithEvents ContextMenu_Data As System.Windows.Forms.ContextMenu
     Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
@@ -90,6 +93,9 @@ Partial Class Form1
         Me.DataTable_Settings = New System.Data.DataTable
         Me.DataColumn5 = New System.Data.DataColumn
         Me.DataColumn6 = New System.Data.DataColumn
+        Me.DataTable_Replacements = New System.Data.DataTable
+        Me.DataColumn7 = New System.Data.DataColumn
+        Me.DataColumn8 = New System.Data.DataColumn
         Me.MainMenu1 = New System.Windows.Forms.MainMenu
         Me.MenuItem1 = New System.Windows.Forms.MenuItem
         Me.MenuItem3 = New System.Windows.Forms.MenuItem
@@ -108,6 +114,7 @@ Partial Class Form1
         CType(Me.DataGrid_ColumnNames, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ProgectData, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataTable_Settings, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DataTable_Replacements, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'Panel1
@@ -357,7 +364,7 @@ Partial Class Form1
         '
         Me.ProgectData.DataSetName = "NewDataSet"
         Me.ProgectData.Locale = New System.Globalization.CultureInfo("en-CA")
-        Me.ProgectData.Tables.AddRange(New System.Data.DataTable() {Me.DataTable_RowData, Me.DataTable_Columns, Me.DataTable_Settings})
+        Me.ProgectData.Tables.AddRange(New System.Data.DataTable() {Me.DataTable_RowData, Me.DataTable_Columns, Me.DataTable_Settings, Me.DataTable_Replacements})
         '
         'DataTable_Settings
         '
@@ -371,6 +378,19 @@ Partial Class Form1
         'DataColumn6
         '
         Me.DataColumn6.ColumnName = "Value"
+        '
+        'DataTable_Replacements
+        '
+        Me.DataTable_Replacements.Columns.AddRange(New System.Data.DataColumn() {Me.DataColumn7, Me.DataColumn8})
+        Me.DataTable_Replacements.TableName = "Replacements"
+        '
+        'DataColumn7
+        '
+        Me.DataColumn7.ColumnName = "what"
+        '
+        'DataColumn8
+        '
+        Me.DataColumn8.ColumnName = "by"
         '
         'MainMenu1
         '
@@ -432,6 +452,7 @@ Partial Class Form1
         CType(Me.DataGrid_ColumnNames, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ProgectData, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DataTable_Settings, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DataTable_Replacements, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
