@@ -55,15 +55,16 @@ Module Fixtures
 End Module
 
 ''' <summary>
-''' A small SMTP server on 127.0.0.1:25 that accepts every message and keeps its envelope and data.
+''' A small SMTP server on port 25 of a loopback address (127.0.0.1 unless told) that accepts every message and keeps its envelope and data.
 ''' </summary>
 Public Class SmtpListener
     Implements IDisposable
 
-    Private ReadOnly listener As New TcpListener(IPAddress.Loopback, 25)
+    Private ReadOnly listener As TcpListener
     Public ReadOnly Messages As New List(Of String)
 
-    Public Sub New()
+    Public Sub New(Optional ByVal address As String = "127.0.0.1")
+        listener = New TcpListener(IPAddress.Parse(address), 25)
         listener.Start()
         Dim serving As New Thread(AddressOf serve)
         serving.IsBackground = True

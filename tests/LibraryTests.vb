@@ -35,6 +35,17 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub CdoSendsThroughTheChosenServer()
+        Using smtp As New SmtpListener("127.0.0.2")
+            Dim m As smartEmail = mail(MailMethod.CDO, "ann@example.com")
+            m.SmtpServer = "127.0.0.2"
+            m.Send()
+            Assert.Equal(1, smtp.Count)
+            Assert.Contains("Subject: Hello", smtp.Messages(0))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmartEmailSendsInABackgroundThread()
         Using smtp As New SmtpListener
             Dim done As New Threading.ManualResetEvent(False)

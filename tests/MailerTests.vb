@@ -20,7 +20,7 @@ Public Class MailerTests
     End Function
 
     <Fact>
-    Public Sub PreviewMergesTheFirstRowAndStepsToTheNext()
+    Public Sub PreviewMergesTheFirstRowAndStepsToTheLast()
         Person.Run(Sub()
                        Dim form As BatchMailer.Form1 = Fixtures.OpenForm1()
                        Dim mailer As BatchSendersControls.BatchMailerControl = prepare(form)
@@ -28,16 +28,19 @@ Public Class MailerTests
                        Person.Answer("Preview", Sub(f As Form)
                                                     Dim preview As BatchSendersControls.PreviewForm = Person.Find(Of BatchSendersControls.PreviewForm)(f)
                                                     seen.Add(preview.TextBox_EmailSubject.Text & "|" & preview.Label_Source.Text)
+                                                    seen.Add("Back " & preview.ToolBarButton_Back.Enabled)
                                                     Dim click As MethodInfo = GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance)
                                                     click.Invoke(preview.ToolBar_Navigation, New Object() {New ToolBarButtonClickEventArgs(preview.ToolBarButton_Forward)})
+                                                    click.Invoke(preview.ToolBar_Navigation, New Object() {New ToolBarButtonClickEventArgs(preview.ToolBarButton_Forward)})
                                                     seen.Add(preview.TextBox_EmailSubject.Text)
+                                                    seen.Add("Next " & preview.ToolBarButton_Forward.Enabled & ", Back " & preview.ToolBarButton_Back.Enabled)
                                                     f.Close()
                                                 End Sub)
                        mailer.Button_Preview.PerformClick()
-                       Assert.Equal(2, seen.Count)
+                       Assert.Equal(4, seen.Count)
                        Assert.StartsWith("News for Ann|Dear Ann, Bye" & vbCrLf, seen(0))
                        Assert.Contains("Powered by SeldaRen technologies", seen(0))
-                       Assert.Equal("News for Nobody", seen(1))
+                       Assert.Equal(New String() {"Back False", "News for Bob", "Next False, Back True"}, seen.Skip(1).ToArray)
                        form.Close()
                    End Sub)
     End Sub

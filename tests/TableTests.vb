@@ -68,9 +68,14 @@ Public Class TableTests
                        drop(form, files)
                        Assert.Equal(2, form.DataTable_RowData.Rows.Count)
                        Assert.Equal("y", form.DataTable_RowData.Rows(0)("B"))
+                       Dim csv As New DataObject
+                       csv.SetData("Csv", "p" & vbTab & "q")
+                       csv.SetData("Text", "p" & vbTab & "q")
+                       drop(form, csv)
+                       Assert.Equal("q", form.DataTable_RowData.Rows(2)("B"))
                        drop(form, New DataObject(DataFormats.Bitmap, New Bitmap(1, 1)))
                        Assert.Contains(Person.MessageBoxes, Function(m) m.EndsWith(": Unsupported format"))
-                       Assert.Equal(2, form.DataTable_RowData.Rows.Count)
+                       Assert.Equal(3, form.DataTable_RowData.Rows.Count)
                        form.Close()
                    End Sub)
     End Sub
