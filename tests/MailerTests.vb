@@ -52,6 +52,9 @@ Public Class MailerTests
                        Dim mailer As BatchSendersControls.BatchMailerControl = prepare(form)
                        mailer.ComboBox_Method.SelectedItem = "CDO"
                        mailer.TextBox_SmtpServer.Text = "127.0.0.1"
+                       Dim replacements As DataTable = form.ProgectData.Tables("Replacements")
+                       replacements.AcceptChanges()
+                       replacements.Select("what = '%Email%'")(0).Delete()
                        Using smtp As New SmtpListener
                            mailer.Button_Send.PerformClick()
                            Assert.Equal(2, smtp.Count)

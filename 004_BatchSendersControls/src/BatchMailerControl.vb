@@ -72,7 +72,7 @@ Public Class BatchMailerControl
 
 #Region "Replacement fields"
     Private Function findReplacement(ByVal name As String) As DataRow
-        For Each r As DataRow In Replacements.Rows
+        For Each r As DataRow In Replacements.Select()
             If r("what").ToString = "%" & name & "%" Then Return r
         Next
         Return Nothing
@@ -141,6 +141,8 @@ Public Class BatchMailerControl
     End Sub
 
     Private Sub Button_Preview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Preview.Click
+        ' Rows deleted in the grid leave the table; common.prepareMessage reads every row it holds.
+        Replacements.AcceptChanges()
         Dim dialog As New Form
         Dim preview As New PreviewForm
         dialog.Text = "Preview"
@@ -160,6 +162,7 @@ Public Class BatchMailerControl
     Private Sub Button_Send_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Send.Click
         sent = 0
         failed = 0
+        Replacements.AcceptChanges()
         Try
             For index As Integer = 0 To _datasource.Rows.Count - 1
                 Dim row As DataRow = _datasource.Rows(index)
