@@ -55,6 +55,9 @@ Public Class MailerTests
                        Dim replacements As DataTable = form.ProgectData.Tables("Replacements")
                        replacements.AcceptChanges()
                        replacements.Select("what = '%Email%'")(0).Delete()
+                       form.DataTable_RowData.Rows.Add("Gone", "gone@example.com")
+                       form.DataTable_RowData.AcceptChanges()
+                       form.DataTable_RowData.Rows(3).Delete()
                        Using smtp As New SmtpListener
                            mailer.Button_Send.PerformClick()
                            Assert.Equal(2, smtp.Count)

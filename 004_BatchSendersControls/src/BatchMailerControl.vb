@@ -141,8 +141,9 @@ Public Class BatchMailerControl
     End Sub
 
     Private Sub Button_Preview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Preview.Click
-        ' Rows deleted in the grid leave the table; common.prepareMessage reads every row it holds.
+        ' Rows deleted in the grids leave their tables; the merge reads every row a table holds.
         Replacements.AcceptChanges()
+        _datasource.AcceptChanges()
         Dim dialog As New Form
         Dim preview As New PreviewForm
         dialog.Text = "Preview"
@@ -163,6 +164,7 @@ Public Class BatchMailerControl
         sent = 0
         failed = 0
         Replacements.AcceptChanges()
+        _datasource.AcceptChanges()
         Try
             For index As Integer = 0 To _datasource.Rows.Count - 1
                 Dim row As DataRow = _datasource.Rows(index)
