@@ -80,11 +80,9 @@ Public Class BatchMailerControl
 
     Public Sub addReplacementField(ByVal name As String, ByVal isText As Boolean)
         If findReplacement(name) Is Nothing Then
-            If isText Then
-                Replacements.Rows.Add(New Object() {"%" & name & "%", common.prefixText & name})
-            Else
-                Replacements.Rows.Add(New Object() {"%" & name & "%", common.prefixField & name})
-            End If
+            Dim prefix As String = common.prefixField
+            If isText Then prefix = common.prefixText
+            Replacements.Rows.Add(New Object() {"%" & name & "%", prefix & name})
         End If
         If Not ComboBox_EmailField.Items.Contains(name) Then ComboBox_EmailField.Items.Add(name)
     End Sub
@@ -96,8 +94,9 @@ Public Class BatchMailerControl
     Public Sub addReplacementFields(ByVal columns As DataColumnCollection, ByVal isText As Boolean)
         For Each r As DataRow In Replacements.Select()
             Dim by As String = r("by").ToString
-            If by.StartsWith(common.prefixField) AndAlso Not columns.Contains(by.Substring(common.prefixField.Length)) Then
-                removeReplacementField(by.Substring(common.prefixField.Length))
+            If by.StartsWith(common.prefixField) Then
+                Dim column As String = by.Substring(common.prefixField.Length)
+                If Not columns.Contains(column) Then removeReplacementField(column)
             End If
         Next
         For Each column As DataColumn In columns
