@@ -62,12 +62,17 @@ Public Class TableTests
         Person.Run(Sub()
                        Dim form As BatchMailer.Form1 = Fixtures.OpenForm1()
                        Dim list As String = Path.Combine(Fixtures.Folder, "dropped.txt")
-                       File.WriteAllText(list, "x" & vbTab & "y" & vbCrLf & "z")
+                       Dim more As String = Path.Combine(Fixtures.Folder, "dropped2.txt")
+                       File.WriteAllText(list, "x" & vbTab & "y")
+                       File.WriteAllText(more, "z")
+                       ' What a drop of files hands the target under Mono.
                        Dim files As New DataObject
-                       files.SetData("FileName", New String() {list})
+                       files.SetData(DataFormats.FileDrop, New String() {list, more})
+                       files.SetData("FileName", list)
                        drop(form, files)
                        Assert.Equal(2, form.DataTable_RowData.Rows.Count)
                        Assert.Equal("y", form.DataTable_RowData.Rows(0)("B"))
+                       Assert.Equal("z", form.DataTable_RowData.Rows(1)("A"))
                        Dim csv As New DataObject
                        csv.SetData("Csv", "p" & vbTab & "q")
                        csv.SetData("Text", "p" & vbTab & "q")

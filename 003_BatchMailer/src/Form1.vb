@@ -207,7 +207,7 @@ Public Class Form1
                     Exit Sub
                 Case "FileName"
                     ' Each file is read whole and appended; OpenText decodes as UTF-8.
-                    For Each strfile As String In CType(e.Data.GetData("FileName"), String())
+                    For Each strfile As String In CType(e.Data.GetData(DataFormats.FileDrop), String())
                         Dim sr As StreamReader = File.OpenText(strfile)
                         pasteIntoGrid1(sr.ReadToEnd)
                         sr.Close()
