@@ -2,6 +2,10 @@
 ' LANVAFENLogin and PreviewForm use), which needs COM and is not on this machine. It is a renderer
 ' and is not rebuilt: Navigate fetches nothing, gives a blank document, sets ReadyState to complete
 ' and raises ProgressChange and DownloadComplete. The control shows its body's HTML as plain text.
+' The login page (an address with login.asp) holds a plain login form, just what LANVAFENLogin
+' reads: an input with id "submit" whose form holds the items "login" and "password". It shows as
+' two text boxes and a button; the typed texts are the items' values, and a press raises the
+' input's onclick. Every other page is blank.
 Namespace SHDocVw
     Public Enum tagREADYSTATE
         READYSTATE_UNINITIALIZED = 0
@@ -53,10 +57,35 @@ Namespace AxSHDocVw
         Public Sub Navigate(ByVal URL As String)
             _readyState = SHDocVw.tagREADYSTATE.READYSTATE_LOADING
             _document = New mshtml.HTMLDocumentClass(Me)
+            Controls.Clear()
+            If URL.Contains("login.asp") Then showLoginForm()
             _readyState = SHDocVw.tagREADYSTATE.READYSTATE_COMPLETE
             Invalidate()
             RaiseEvent ProgressChange(Me, New DWebBrowserEvents2_ProgressChangeEvent(100, 100))
             RaiseEvent DownloadComplete(Me, EventArgs.Empty)
+        End Sub
+
+        Private Sub showLoginForm()
+            Dim submit As New mshtml.HTMLInputElementClass
+            submit.form = New mshtml.HTMLFormElementClass
+            Dim top As Integer = 8
+            For Each name As String In New String() {"login", "password"}
+                Dim item As New mshtml.HTMLInputElementClass
+                Dim box As New TextBox
+                box.Name = name
+                box.Location = New Point(8, top)
+                box.UseSystemPasswordChar = (name = "password")
+                AddHandler box.TextChanged, Sub() item.value = box.Text
+                Controls.Add(box)
+                submit.form.Add(name, item)
+                top += box.Height + 8
+            Next
+            Dim button As New Button
+            button.Text = "Login"
+            button.Location = New Point(8, top)
+            AddHandler button.Click, Sub() submit.click()
+            Controls.Add(button)
+            _document.elements.Add("submit", submit)
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
@@ -103,8 +132,11 @@ Namespace mshtml
             body = New HTMLBody(owner)
         End Sub
 
-        ' A blank document holds no elements.
+        ' The elements by id; a blank document holds none.
+        Friend ReadOnly elements As New Dictionary(Of String, Object)
+
         Public Function getElementById(ByVal id As String) As Object
+            If elements.ContainsKey(id) Then Return elements(id)
             Return Nothing
         End Function
     End Class
@@ -120,6 +152,10 @@ Namespace mshtml
         Public Event HTMLButtonElementEvents_Event_onclick As HTMLButtonElementEvents_onclickEventHandler
         Public value As String
         Public form As HTMLFormElementClass
+
+        Friend Sub click()
+            RaiseEvent HTMLButtonElementEvents_Event_onclick()
+        End Sub
     End Class
 
 End Namespace

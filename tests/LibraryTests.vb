@@ -133,19 +133,46 @@ Public Class LoginTests
     End Sub
 
     <Fact>
-    Public Sub TheActivityLogShowsAndHides()
+    Public Sub TheLoginFormSendsLoginAndPasswordToTheRegistrationServiceThatRefuses()
+        Person.Run(Sub()
+                       IO.File.Delete("html.xml")
+                       Dim login As BraviVia.LANVAFENLogin = newLogin()
+                       Dim changes As Integer = 0
+                       AddHandler login.stateChanged, Sub() changes += 1
+                       login.login()
+                       Dim page As Control = login.AxWebBrowser1
+                       page.Controls("login").Text = "alice"
+                       page.Controls("password").Text = "secret"
+                       Person.Find(Of Button)(page).PerformClick()
+                       Dim input As DataTable = login.LoginData.Tables("Input")
+                       Assert.Equal("alice", input.Select("key='login'")(0)("value"))
+                       Assert.Equal("secret", input.Select("key='password'")(0)("value"))
+                       Dim logged As String() = events(login)
+                       Assert.Contains("Trying to get user information from Internet server...", logged)
+                       Assert.Contains("Configuration ready: True", logged)
+                       Assert.Contains("Can bind to service: False", logged)
+                       Assert.NotEmpty(login.LoginData.Tables("Errors").Rows)
+                       Assert.Equal(1, changes)
+                       Assert.False(login.loginConfirmed)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheActivityLogShowsAndHidesTheRowsAddedToIt()
         Person.Run(Sub()
                        IO.File.Delete("html.xml")
                        Dim basics As New BraviVia.LANVAFENLogin_basics
                        Dim login As New BraviVia.LANVAFENLogin(basics)
                        Dim host As New Form
                        host.Controls.Add(login)
-                       login.login()
                        host.Show()
+                       login.login()
                        Dim toggle As Button = Person.Find(Of Button)(login.DataGrid_Errors)
                        toggle.PerformClick()
                        Assert.Equal(104, login.DataGrid_Errors.Height)
                        Assert.Equal("Hide", toggle.Text)
+                       Assert.Equal(1, login.DataGrid_Errors.VisibleRowCount)
+                       login.DataGrid_Errors.Focus()
                        toggle.PerformClick()
                        Assert.Equal(22, login.DataGrid_Errors.Height)
                        host.Close()

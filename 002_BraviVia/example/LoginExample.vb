@@ -17,9 +17,8 @@ Module LoginExample
         host.ClientSize = New Size(600, login.Height)
         login.Dock = DockStyle.Fill
         host.Controls.Add(login)
-        ' Called before the form shows the control: Mono's DataGrid keeps only the rows that the
-        ' activity log holds when it binds, and fails when it takes the focus over an empty log.
-        login.login()
+        ' Called once the control has loaded, as a host does.
+        AddHandler host.Load, Sub() login.login()
         Application.Run(host)
     End Sub
 End Module

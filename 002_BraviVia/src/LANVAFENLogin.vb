@@ -182,6 +182,16 @@ Partial Public Class LANVAFENLogin
         Me.buttonHideLogs.Left = 90
         Me.buttonHideLogs.Top = 3
         Me.DataGrid_Errors.Controls.Add(Me.buttonHideLogs)
+
+        ' Mono's read-only DataGrid misses a row added to an empty log, then fails when it takes the
+        ' focus: the log takes no new rows from the grid, and the grid binds anew once the view has a row.
+        tableEvents.DefaultView.AllowNew = False
+        AddHandler tableEvents.RowChanged, AddressOf tableEvents_RowChanged
+    End Sub
+
+    Private Sub tableEvents_RowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
+        Me.DataGrid_Errors.DataSource = Nothing
+        Me.DataGrid_Errors.DataSource = tableEvents
     End Sub
 
     Private Function makeErrSelectStatement() As String
