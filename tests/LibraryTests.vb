@@ -39,7 +39,7 @@ Public Class LibraryTests
         Using smtp As New SmtpListener("127.0.0.2")
             Dim m As smartEmail = mail(MailMethod.CDO, "ann@example.com")
             m.SmtpServer = "127.0.0.2"
-            m.Send()
+            Assert.True(m.Send())
             Assert.Equal(1, smtp.Count)
             Assert.Contains("Subject: Hello", smtp.Messages(0))
         End Using
@@ -71,6 +71,10 @@ Public Class LibraryTests
                                       End Sub
         m.Send(False, row)
         Assert.Same(row, failedRow)
+        Assert.Contains("Error during sending email", failure)
+        failure = Nothing
+        m.Send(False, "not a row")
+        Assert.Null(failedRow)
         Assert.Contains("Error during sending email", failure)
     End Sub
 End Class

@@ -345,6 +345,7 @@ Public Class smartEmail
                 sendInSeparateThread()
 
             End If
+            Send = True
         Catch ex As Exception
             ' Only errors raised while copying the snapshot or starting the thread reach this
             ' Catch in background mode. Delivery errors are handled inside sendInSeparateThread.
@@ -402,7 +403,7 @@ Public Class smartEmail
                     mailerObject = New methods.PersistMail
                     mailerObject.FromName = data.fromName
                     mailerObject.SmtpServer = data.SmtpServer
-                    CType(mailerObject, methods.PersistMail).SMTPCredentials = SMTPCredentials
+                    CType(mailerObject, methods.PersistMail).SMTPCredentials = data.credentials
 
             End Select
 
@@ -433,7 +434,7 @@ Public Class smartEmail
         Catch ex As Exception
 
             'send error if we have any errors registered
-            RaiseEvent failedSendingTo(ex.Message, data.sendTo, data.Tag)
+            RaiseEvent failedSendingTo(ex.Message, data.sendTo, TryCast(data.Tag, System.Data.DataRow))
 
         Finally
             ' The handler added after the Select forwards the mailer's successfullySentTo as this
