@@ -155,7 +155,7 @@ Public Class ODBCInfo
                 ' The fourth restriction filters on TABLE_TYPE, and Nothing means no filter.
                 v = New Object() {Nothing, Nothing, Nothing, Nothing}
             Case TableTypes.System
-                v = New Object() {Nothing, Nothing, Nothing, "SYSTEM"}
+                v = New Object() {Nothing, Nothing, Nothing, "SYSTEM TABLE"}
             Case TableTypes.Views
                 v = New Object() {Nothing, Nothing, Nothing, "VIEW"}
             Case TableTypes.User
