@@ -113,6 +113,12 @@ Public Class TableTests
                    End Sub)
     End Sub
 
+    Private Sub pickAgain(ByVal form As BatchMailer.Form1)
+        form.TreeViewNameTables.SelectedNode = Nothing
+        form.DataTable_RowData.Clear()
+        form.TreeViewNameTables.SelectedNode = form.TreeViewNameTables.Nodes(0)
+    End Sub
+
     Private Sub answerOdbc(ByVal dsn As String)
         Person.Answer("Connect to ODBC", Sub(f As Form)
                                              Dim dialog As BatchMailer.frmODBCConnect = CType(f, BatchMailer.frmODBCConnect)
@@ -134,6 +140,11 @@ Public Class TableTests
                        Assert.Equal("bob@example.com", form.DataTable_RowData.Rows(1)("Email"))
                        Assert.EndsWith("; Table: people", form.Label_GridCaption.Text)
                        Assert.Contains("%Email%=field: Email", fields(form))
+                       ' A cancelled Data Link dialog leaves the tables read from ODBC.
+                       Person.Answer("Data Link Properties", Sub(f As Form) CType(f.CancelButton, Button).PerformClick())
+                       form.MenuItem7.PerformClick()
+                       pickAgain(form)
+                       Assert.Equal("bob@example.com", form.DataTable_RowData.Rows(1)("Email"))
                        form.Close()
                    End Sub)
     End Sub
@@ -168,6 +179,12 @@ Public Class TableTests
                        form.TreeViewNameTables.SelectedNode = form.TreeViewNameTables.Nodes(0)
                        Assert.Equal(2, form.DataTable_RowData.Rows.Count)
                        Assert.Equal("Source: " & Fixtures.ListFile & "; Table: people", form.Label_GridCaption.Text)
+                       ' A cancelled ODBC dialog leaves the tables read from OLE DB.
+                       Person.Answer("Connect to ODBC", Sub(f As Form) f.Close())
+                       form.butApplyODBC.PerformClick()
+                       Assert.Empty(form.ListViewLogsConnect.Items)
+                       pickAgain(form)
+                       Assert.Equal(2, form.DataTable_RowData.Rows.Count)
                        form.Close()
                    End Sub)
     End Sub

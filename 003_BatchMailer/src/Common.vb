@@ -8,6 +8,7 @@ Module common
         p.StartInfo.UseShellExecute = True
         p.StartInfo.RedirectStandardOutput = False
         p.Start()
+        ExecuteFile = True
         ' Dispose releases only the handle; the started program keeps running.
         p.Dispose()
     End Function

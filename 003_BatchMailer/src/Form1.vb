@@ -208,9 +208,9 @@ Public Class Form1
                 Case "FileName"
                     ' Each file is read whole and appended; OpenText decodes as UTF-8.
                     For Each strfile As String In CType(e.Data.GetData(DataFormats.FileDrop), String())
-                        Dim sr As StreamReader = File.OpenText(strfile)
-                        pasteIntoGrid1(sr.ReadToEnd)
-                        sr.Close()
+                        Using sr As StreamReader = File.OpenText(strfile)
+                            pasteIntoGrid1(sr.ReadToEnd)
+                        End Using
                     Next strfile
                     Exit Sub
             End Select
@@ -251,6 +251,8 @@ Public Class Form1
             If CType(myOLEDBconnection, _Connection).ConnectionString.IndexOf("Persist Security Info=False") >= 0 And CType(myOLEDBconnection, _Connection).ConnectionString.IndexOf("Integrated Security=") < 0 Then Me.ListViewLogsConnect.Items.Add("Please reconnect again and check ""Allow saving password""", 2) : Exit Sub
             ' Only the connection string is kept; the ADO connection is closed below.
             _connectionOLEDB.ConnectionString = CType(myOLEDBconnection, _Connection).ConnectionString
+            ' From here on AfterSelect reads the tables listed from the OLE DB connection.
+            Me.isODBC = False
 
             myODBClink = Nothing
             If Not (myOLEDBconnection Is Nothing) Then
@@ -277,9 +279,6 @@ Public Class Form1
                 If CType(myOLEDBconnection, _Connection).State <> 0 Then CType(myOLEDBconnection, _Connection).Close()
                 myOLEDBconnection = Nothing
             End If
-            ' Runs on cancel and failure too; isODBC decides which connection AfterSelect reads
-            ' from.
-            Me.isODBC = False
             Me.TreeViewNameTables.Visible = True
         End Try
 
@@ -299,6 +298,8 @@ Public Class Form1
             _connectionODBC.ConnectionString = dlg.ConnectionString
         End If
         dlg.Close()
+        ' A cancelled dialog leaves the listed tables and the connection they are read from.
+        If dlg.DialogResult = Windows.Forms.DialogResult.Cancel Then RemoveHandler dlg.error_occured, AddressOf Me.handle_error : Exit Sub
         Try
             connectODBC.Open()
             Dim myDatatable As New DataTable
@@ -323,7 +324,7 @@ Public Class Form1
             End If
             Me.isODBC = True
             Me.TreeViewNameTables.Visible = True
-            AddHandler dlg.error_occured, AddressOf Me.handle_error
+            RemoveHandler dlg.error_occured, AddressOf Me.handle_error
         End Try
 
     End Sub

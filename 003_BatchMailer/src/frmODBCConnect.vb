@@ -93,32 +93,33 @@ Public Class frmODBCConnect
     End Property
 
     Private Function GetPathFile(ByVal extension As String) As String
-        Dim openFileDialog1 As New OpenFileDialog()
+        Using openFileDialog1 As New OpenFileDialog()
 
-        openFileDialog1.InitialDirectory = "c:\"
-        openFileDialog1.Filter = extension
-        ' FilterIndex is 1-based, so for the text filter 2 preselects the *.csv entry.
-        openFileDialog1.FilterIndex = 2
-        openFileDialog1.RestoreDirectory = True
+            openFileDialog1.InitialDirectory = "c:\"
+            openFileDialog1.Filter = extension
+            ' FilterIndex is 1-based, so for the text filter 2 preselects the *.csv entry.
+            openFileDialog1.FilterIndex = 2
+            openFileDialog1.RestoreDirectory = True
 
-        ' On cancel this returns Nothing, which empties the calling text box.
-        If openFileDialog1.ShowDialog() = DialogResult.OK Then
-            Return openFileDialog1.FileName
-        Else
-        End If
+            ' On cancel this returns Nothing, and the calling text box keeps its path.
+            If openFileDialog1.ShowDialog() = DialogResult.OK Then
+                Return openFileDialog1.FileName
+            Else
+            End If
+        End Using
 
     End Function
 
     Private Sub butOpenAccess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        txtPathAccess.Text = GetPathFile("Microsoft Access files (*.mdb)|*.mdb")
+        txtPathAccess.Text = If(GetPathFile("Microsoft Access files (*.mdb)|*.mdb"), txtPathAccess.Text)
     End Sub
 
     Private Sub butOpenExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        txtPathExcel.Text = GetPathFile("Microsoft Excel files (*.xls)|*.xls")
+        txtPathExcel.Text = If(GetPathFile("Microsoft Excel files (*.xls)|*.xls"), txtPathExcel.Text)
     End Sub
 
     Private Sub butOpenText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        txtText.Text = GetPathFile("Text files (*.txt)|*.txt|(*.csv)|*.csv")
+        txtText.Text = If(GetPathFile("Text files (*.txt)|*.txt|(*.csv)|*.csv"), txtText.Text)
     End Sub
 
     Private Sub MSSQLShema()
