@@ -100,6 +100,7 @@ Module HTMauthentification
         ProcDownloader.StartInfo.UseShellExecute = True
         ProcDownloader.StartInfo.RedirectStandardOutput = False
         ProcDownloader.Start()
+        ExecuteFile = True
         ProcDownloader.Dispose()
     End Function
 

@@ -113,7 +113,7 @@ Partial Public Class LANVAFENLogin
         '
         'DataGridTextBoxColumn1
         '
-        Me.DataGridTextBoxColumn1.Format = "hh:mm"
+        Me.DataGridTextBoxColumn1.Format = "HH:mm"
         Me.DataGridTextBoxColumn1.FormatInfo = Nothing
         Me.DataGridTextBoxColumn1.HeaderText = "Time"
         Me.DataGridTextBoxColumn1.MappingName = "Time"
