@@ -140,9 +140,12 @@ Public Class TableTests
                        Assert.Equal("bob@example.com", form.DataTable_RowData.Rows(1)("Email"))
                        Assert.EndsWith("; Table: people", form.Label_GridCaption.Text)
                        Assert.Contains("%Email%=field: Email", fields(form))
-                       ' A cancelled Data Link dialog leaves the tables read from ODBC.
+                       ' A cancelled or failed OLE DB connect leaves the tables read from ODBC.
                        Person.Answer("Data Link Properties", Sub(f As Form) CType(f.CancelButton, Button).PerformClick())
                        form.MenuItem7.PerformClick()
+                       pickAgain(form)
+                       Assert.Equal("bob@example.com", form.DataTable_RowData.Rows(1)("Email"))
+                       Assert.Single(connectOleDb(form, "Provider=NoSuchDriver;Database=x"))
                        pickAgain(form)
                        Assert.Equal("bob@example.com", form.DataTable_RowData.Rows(1)("Email"))
                        form.Close()
@@ -179,10 +182,15 @@ Public Class TableTests
                        form.TreeViewNameTables.SelectedNode = form.TreeViewNameTables.Nodes(0)
                        Assert.Equal(2, form.DataTable_RowData.Rows.Count)
                        Assert.Equal("Source: " & Fixtures.ListFile & "; Table: people", form.Label_GridCaption.Text)
-                       ' A cancelled ODBC dialog leaves the tables read from OLE DB.
+                       ' A cancelled or failed ODBC connect leaves the tables read from OLE DB.
                        Person.Answer("Connect to ODBC", Sub(f As Form) f.Close())
                        form.butApplyODBC.PerformClick()
                        Assert.Empty(form.ListViewLogsConnect.Items)
+                       pickAgain(form)
+                       Assert.Equal(2, form.DataTable_RowData.Rows.Count)
+                       answerOdbc("nosuchdsn")
+                       form.butApplyODBC.PerformClick()
+                       Assert.NotEmpty(form.ListViewLogsConnect.Items)
                        pickAgain(form)
                        Assert.Equal(2, form.DataTable_RowData.Rows.Count)
                        form.Close()

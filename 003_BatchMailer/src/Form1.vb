@@ -251,8 +251,6 @@ Public Class Form1
             If CType(myOLEDBconnection, _Connection).ConnectionString.IndexOf("Persist Security Info=False") >= 0 And CType(myOLEDBconnection, _Connection).ConnectionString.IndexOf("Integrated Security=") < 0 Then Me.ListViewLogsConnect.Items.Add("Please reconnect again and check ""Allow saving password""", 2) : Exit Sub
             ' Only the connection string is kept; the ADO connection is closed below.
             _connectionOLEDB.ConnectionString = CType(myOLEDBconnection, _Connection).ConnectionString
-            ' From here on AfterSelect reads the tables listed from the OLE DB connection.
-            Me.isODBC = False
 
             myODBClink = Nothing
             If Not (myOLEDBconnection Is Nothing) Then
@@ -269,6 +267,8 @@ Public Class Form1
                     Me.TreeViewNameTables.Nodes.Add(New TreeNode(row.Item("Table_Name").ToString))
                 Next row
                 Me.TreeViewNameTables.EndUpdate()
+                ' AfterSelect reads the tables listed from the connection that listed them.
+                Me.isODBC = False
             End If
             myDatatable = Nothing
         Catch ex As Exception
@@ -313,6 +313,7 @@ Public Class Form1
                     Me.TreeViewNameTables.Nodes.Add(New TreeNode(row.Item("Table_Name").ToString))
                 Next row
                 Me.TreeViewNameTables.EndUpdate()
+                Me.isODBC = True
             End If
             myDatatable = Nothing
         Catch ex As Exception
@@ -322,7 +323,6 @@ Public Class Form1
                 If Not connectODBC.State = ConnectionState.Closed Then connectODBC.Close()
                 connectODBC = Nothing
             End If
-            Me.isODBC = True
             Me.TreeViewNameTables.Visible = True
             RemoveHandler dlg.error_occured, AddressOf Me.handle_error
         End Try
