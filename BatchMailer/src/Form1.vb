@@ -140,9 +140,9 @@ Public Class Form1
     ''' </summary>
     Private Sub DataTable_Columns_ColumnChanging(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs) Handles DataTable_Columns.ColumnChanging
         If Not e.Row.IsNull(e.Column) Then
-            Dim v1 As String = DataTable_RowData.Columns(e.Row.Item(e.Column).ToString).ColumnName
+            Dim oldName As String = DataTable_RowData.Columns(e.Row.Item(e.Column).ToString).ColumnName
             DataTable_RowData.Columns(e.Row.Item(e.Column).ToString).ColumnName = e.ProposedValue.ToString
-            Me.BatchMailer1.removeReplacementField(v1)
+            Me.BatchMailer1.removeReplacementField(oldName)
             Me.BatchMailer1.addReplacementField(e.ProposedValue.ToString, False)
         End If
     End Sub
@@ -230,14 +230,14 @@ Public Class Form1
         'Use DataLink to get the connectionstring from the user.
         Dim myOLEDBconnection As ADODB.Connection
         myOLEDBconnection = New ADODB.Connection
-        Dim myODBClink As DataLinks
+        Dim myDataLink As DataLinks
 
         Try
-            myODBClink = New DataLinks
+            myDataLink = New DataLinks
             ' Parents the Data Link dialog to this form.
-            CType(myODBClink, MSDASC.IDataSourceLocator).hWnd = Me.Handle.ToInt32
+            CType(myDataLink, MSDASC.IDataSourceLocator).hWnd = Me.Handle.ToInt32
             myOLEDBconnection = New ADODB.Connection
-            myOLEDBconnection = CType(CType(myODBClink, MSDASC.IDataSourceLocator).PromptNew, ADODB.Connection)
+            myOLEDBconnection = CType(CType(myDataLink, MSDASC.IDataSourceLocator).PromptNew, ADODB.Connection)
 
             ' PromptNew returns Nothing when the user cancels the Data Link dialog.
             If myOLEDBconnection Is Nothing Then Exit Sub
@@ -252,7 +252,7 @@ Public Class Form1
             ' Only the connection string is kept; the ADO connection is closed below.
             _connectionOLEDB.ConnectionString = CType(myOLEDBconnection, _Connection).ConnectionString
 
-            myODBClink = Nothing
+            myDataLink = Nothing
             If Not (myOLEDBconnection Is Nothing) Then
                 If CType(myOLEDBconnection, _Connection).State <> 0 Then CType(myOLEDBconnection, _Connection).Close()
                 myOLEDBconnection = Nothing
@@ -274,7 +274,7 @@ Public Class Form1
         Catch ex As Exception
             Me.ListViewLogsConnect.Items.Add(ex.Message, 2)
         Finally
-            myODBClink = Nothing
+            myDataLink = Nothing
             If Not (myOLEDBconnection Is Nothing) Then
                 If CType(myOLEDBconnection, _Connection).State <> 0 Then CType(myOLEDBconnection, _Connection).Close()
                 myOLEDBconnection = Nothing

@@ -12,7 +12,7 @@ Public Class ODBCInfo
     Private Declare Function SQLAllocEnv Lib "ODBC32.DLL" (ByRef env As IntPtr) As Short
     Private Declare Function SQLFreeHandle Lib "odbc32.dll" (ByVal handleType As Int16, ByVal Handle As IntPtr) As Int16
     Private Declare Function SQLDataSources Lib "ODBC32.DLL" (ByVal WindowHandle As IntPtr, ByVal Direction As Int16, ByVal DSNBuffer As String, ByVal DSNBufferLength As Int16, ByRef DSNLength As Int16, ByVal DESCBuffer As String, ByVal DESCBufferLength As Int16, ByRef DESCLength As Int16) As Int16
-    Private Declare Function SQLGetDiagRec Lib "odbc32.dll" (ByVal iHType As Int16, ByVal lHInput As IntPtr, ByVal iRecNumber As Int16, ByVal szSQLState As String, ByRef iNativeError As Int32, ByVal strMessageText As String, ByVal ByValiBufferLength As Int16, ByRef iTextLength As Int16) As Int16
+    Private Declare Function SQLGetDiagRec Lib "odbc32.dll" (ByVal iHType As Int16, ByVal lHInput As IntPtr, ByVal iRecNumber As Int16, ByVal szSQLState As String, ByRef iNativeError As Int32, ByVal strMessageText As String, ByVal iBufferLength As Int16, ByRef iTextLength As Int16) As Int16
 
     Private Const SQL_BUFFER_SIZE As Int16 = 1024
     Private Const SQL_FETCH_NEXT As Int16 = 1

@@ -47,23 +47,23 @@ Module common
         ' An empty source table leaves index at -1, which switches to preview mode.
         If Not index >= 0 And sourceTable.Rows.Count > 0 Then index = 0 'if there is no selection just start with the first element
         Dim r As DataRow
-        Dim siefr As String
+        Dim replacement As String
         Dim fieldname As String
         For Each r In replaceTable.Rows
-            siefr = r("by").ToString
+            replacement = r("by").ToString
             If index >= 0 Then   'process per record
                 ' The text after the prefix length names the column, so "field: Email" reads
                 ' Email. A null gives empty text, and other values are inserted as they stand.
-                If siefr.IndexOf(prefixField) >= 0 Then
-                    fieldname = siefr.Substring(Len(prefixField), siefr.Length - Len(prefixField))
-                    If sourceTable.Rows(index).IsNull(fieldname) Then siefr = "" Else siefr = sourceTable.Rows(index)(fieldname).ToString
+                If replacement.IndexOf(prefixField) >= 0 Then
+                    fieldname = replacement.Substring(Len(prefixField), replacement.Length - Len(prefixField))
+                    If sourceTable.Rows(index).IsNull(fieldname) Then replacement = "" Else replacement = sourceTable.Rows(index)(fieldname).ToString
                 End If
             Else
                 ' In preview, "field: Email" becomes "[field: Email]".
-                siefr = "[" + siefr + "]"
+                replacement = "[" + replacement + "]"
             End If
             ' Matching ignores case and replaces every occurrence.
-            retStr = Replace(retStr, r("what").ToString, siefr, , , CompareMethod.Text)
+            retStr = Replace(retStr, r("what").ToString, replacement, , , CompareMethod.Text)
         Next
         Return retStr
     End Function

@@ -313,10 +313,10 @@ Partial Public Class LANVAFENLogin
                         Me.loginConfirmed = True
                         tableEvents.Rows.Add(New Object() {Now, "User data obtained from service"})
                         Try
-                            Dim osp As String
+                            Dim source As String
                             For Each row As DataRow In Me.tableErrors.Select()
-                                osp = row("Source").ToString.ToLower
-                                Select Case osp
+                                source = row("Source").ToString.ToLower
+                                Select Case source
                                     Case "critical_message"
                                         MsgBox(row("Message").ToString, MsgBoxStyle.Critical, "")
                                         row.Delete()

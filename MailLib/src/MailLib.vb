@@ -646,9 +646,9 @@ Namespace methods
         ''' </summary>
         Shadows Function Send(Optional ByVal separateThread As Boolean = False, Optional ByRef Tag As Object = Nothing) As Boolean Implements iMailer.Send
             Dim email As String
-            Dim Email2 As Object
+            Dim mailer As Object
             Try
-                Email2 = New ASPEMAILLib.MailSenderClass
+                mailer = New ASPEMAILLib.MailSenderClass
             Catch ex As Exception
                 MsgBox("Error initiating Persist AspEMail componet v 4.5 or greater. Make sure it is installed and configured properly. Check http://www.persits.com/ for help.")
             End Try
@@ -658,45 +658,45 @@ Namespace methods
                 ' enumerator. The lock only excludes code that locks the same list.
                 For Each email In _to.Clone()
                     'add emails in array to email TO list
-                    Email2.AddAddress(email)
+                    mailer.AddAddress(email)
                 Next
 
             End SyncLock
 
             'check to see if SMTP values are defined
-            Email2.Host = _SmtpServer
+            mailer.Host = _SmtpServer
             ' Credentials are optional. Without them, no Username or Password is set on the
             ' component.
             If Not _credentials Is Nothing Then
 
-                Email2.Username = _credentials.login
-                Email2.Password = _credentials.password
+                mailer.Username = _credentials.login
+                mailer.Password = _credentials.password
 
             End If
-            Email2.From = _from
-            Email2.FromName = _fromName
-            Email2.Subject = _subject
+            mailer.From = _from
+            mailer.FromName = _fromName
+            mailer.Subject = _subject
 
             ' Maps to the component's numeric scale, where 1 is most urgent: High gives 1, Normal
             ' 3, Low 5.
             Select Case _Priority
                 Case Web.Mail.MailPriority.High
-                    Email2.Priority = 1
+                    mailer.Priority = 1
                 Case Web.Mail.MailPriority.Low
-                    Email2.Priority = 5
+                    mailer.Priority = 5
                 Case Web.Mail.MailPriority.Normal
-                    Email2.Priority = 3
+                    mailer.Priority = 3
             End Select
 
-            Email2.IsHTML = isHTML
-            Email2.Body = _body
+            mailer.IsHTML = isHTML
+            mailer.Body = _body
 
             'send email
             Try
 
                 ' successfullySentTo passes the recipient list object itself, so handlers see any
                 ' later changes made to it.
-                Email2.Send()
+                mailer.Send()
                 RaiseEvent successfullySentTo(_to)
 
             Catch ex As Exception
@@ -705,7 +705,7 @@ Namespace methods
 
             End Try
 
-            Email2 = Nothing
+            mailer = Nothing
 
             Send = True
 
@@ -858,8 +858,8 @@ Namespace methods
         Shadows Function Send(Optional ByVal separateThread As Boolean = False, Optional ByRef Tag As Object = Nothing) As Boolean Implements iMailer.Send
 
             Dim email As String
-            Dim Email2 As DSMAILERLib.Mailer = New DSMAILERLib.MailerClass
-            Email2.TOs.Clear()
+            Dim mailer As DSMAILERLib.Mailer = New DSMAILERLib.MailerClass
+            mailer.TOs.Clear()
             'now what we do on each separate thread: assimilate the list of emails to send to
             'lock the TO (CDO can't handle two things at the same time (or their processor is too slow), therefore, we shoulld just clear it and repopulate
             'it again from the variable which was passed to us by value
@@ -870,25 +870,25 @@ Namespace methods
                 ' non-String item.
                 For Each email In _to.ToArray(GetType(String))
 
-                    Email2.TOs.Add(email, "")
+                    mailer.TOs.Add(email, "")
 
                 Next
 
             End SyncLock
 
-            Email2.FromName = _fromName
-            Email2.FromAddress = _from
+            mailer.FromName = _fromName
+            mailer.FromAddress = _from
 
-            Email2.Subject = _subject
+            mailer.Subject = _subject
 
             'Get or set the mailer priority.
-            Email2.Priority = _Priority
+            mailer.Priority = _Priority
 
             'add DNS servers if we have any
             If Not _DNSServers Is Nothing Then
 
                 For Each email In _DNSServers
-                    Email2.DNSServers.Add(email, 1, 3)
+                    mailer.DNSServers.Add(email, 1, 3)
                 Next
 
             End If
@@ -896,14 +896,14 @@ Namespace methods
 
             ' Only MailFormat.Text goes to Body. Any other format is sent as HTMLBody.
             If _format = MailFormat.Text Then
-                Email2.Body = _body
+                mailer.Body = _body
             Else
-                Email2.HTMLBody = _body
+                mailer.HTMLBody = _body
             End If
 
             Try
 
-                Email2.SendMail()
+                mailer.SendMail()
                 ' Unlike the other mailers, this raises successfullySentTo with Nothing, so
                 ' handlers must accept a Nothing list.
                 RaiseEvent successfullySentTo(Nothing)
@@ -914,7 +914,7 @@ Namespace methods
                 Throw New Exception("Error during sending email to " + _to(0) + " >>> " + ex.Message)
 
             Finally
-                Email2 = Nothing
+                mailer = Nothing
             End Try
 
             Send = True
