@@ -17,14 +17,7 @@ Namespace ADODB
         adStateOpen = 1
     End Enum
 
-    Public Interface _Connection
-        Property ConnectionString() As String
-        ReadOnly Property State() As Integer
-        Sub Close()
-    End Interface
-
     Public Class Connection
-        Implements _Connection
 
         Private Declare Function SQLAllocHandle Lib "odbc32.dll" (ByVal handleType As Short, ByVal inputHandle As IntPtr, ByRef outputHandle As IntPtr) As Short
         Private Declare Function SQLFreeHandle Lib "odbc32.dll" (ByVal handleType As Short, ByVal handle As IntPtr) As Short
@@ -47,7 +40,7 @@ Namespace ADODB
         Private dbc As IntPtr = IntPtr.Zero
         Private _connectionString As String
 
-        Public Property ConnectionString() As String Implements _Connection.ConnectionString
+        Public Property ConnectionString() As String
             Get
                 Return _connectionString
             End Get
@@ -56,7 +49,7 @@ Namespace ADODB
             End Set
         End Property
 
-        Public ReadOnly Property State() As Integer Implements _Connection.State
+        Public ReadOnly Property State() As Integer
             Get
                 If dbc = IntPtr.Zero Then Return ObjectStateEnum.adStateClosed
                 Return ObjectStateEnum.adStateOpen
@@ -82,7 +75,7 @@ Namespace ADODB
             dbc = connection
         End Sub
 
-        Public Sub Close() Implements _Connection.Close
+        Public Sub Close()
             If dbc <> IntPtr.Zero Then
                 SQLDisconnect(dbc)
                 SQLFreeHandle(SQL_HANDLE_DBC, dbc)

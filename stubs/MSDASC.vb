@@ -3,17 +3,11 @@
 ' ADODB.Connection that carries the string, or Nothing on Cancel.
 Namespace MSDASC
 
-    Public Interface IDataSourceLocator
-        Property hWnd() As Integer
-        Function PromptNew() As Object
-    End Interface
-
     Public Class DataLinks
-        Implements IDataSourceLocator
 
         Private _hWnd As Integer
 
-        Public Property hWnd() As Integer Implements IDataSourceLocator.hWnd
+        Public Property hWnd() As Integer
             Get
                 Return _hWnd
             End Get
@@ -22,7 +16,7 @@ Namespace MSDASC
             End Set
         End Property
 
-        Public Function PromptNew() As Object Implements IDataSourceLocator.PromptNew
+        Public Function PromptNew() As Object
             Dim dialog As New Form
             Dim box As New TextBox
             Dim ok As New Button

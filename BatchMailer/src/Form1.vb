@@ -27,10 +27,8 @@ Public Class Form1
         End Try
 
         Me.TabPageMailer.SuspendLayout()
-        Dim dat As DataSet = Me.ProgectData
         ' Built only after ReadXml so the control receives the loaded data.
-        BatchMailer1 = New BatchMailerControl(dat)
-        Me.ProgectData = dat
+        BatchMailer1 = New BatchMailerControl(Me.ProgectData)
         BatchMailer1.datasource = Me.DataTable_RowData
         Me.BatchMailer1.addReplacementFields(Me.DataTable_RowData.Columns, False)
         Me.BatchMailer1.Dock = System.Windows.Forms.DockStyle.Fill
@@ -86,9 +84,7 @@ Public Class Form1
         ProgectData.Tables.Item("RowData").Clear()
         ProgectData.Tables.Item("Columns").Clear()
 
-        Dim ds As DataSet = ProgectData
-        BatchMailer1.saveSettings(ds)
-        ProgectData = ds
+        BatchMailer1.saveSettings(ProgectData)
 
         ProgectData.WriteXml(defaultPath() + "mailer.xml")
     End Sub
@@ -228,36 +224,34 @@ Public Class Form1
         Me.butApply.Focus()
         Me.butApply.Update()
         'Use DataLink to get the connectionstring from the user.
-        Dim myOLEDBconnection As ADODB.Connection
-        myOLEDBconnection = New ADODB.Connection
+        Dim myOLEDBconnection As ADODB.Connection = Nothing
         Dim myDataLink As DataLinks
 
         Try
             myDataLink = New DataLinks
             ' Parents the Data Link dialog to this form.
-            CType(myDataLink, MSDASC.IDataSourceLocator).hWnd = Me.Handle.ToInt32
-            myOLEDBconnection = New ADODB.Connection
-            myOLEDBconnection = CType(CType(myDataLink, MSDASC.IDataSourceLocator).PromptNew, ADODB.Connection)
+            myDataLink.hWnd = Me.Handle.ToInt32
+            myOLEDBconnection = CType(myDataLink.PromptNew, ADODB.Connection)
 
             ' PromptNew returns Nothing when the user cancels the Data Link dialog.
             If myOLEDBconnection Is Nothing Then Exit Sub
-            If CType(myOLEDBconnection, _Connection).ConnectionString Is Nothing Then Exit Sub
+            If myOLEDBconnection.ConnectionString Is Nothing Then Exit Sub
 
             ' ODBC sources go through the separate ODBC button instead.
-            If CType(myOLEDBconnection, _Connection).ConnectionString.IndexOf("Provider=MSDASQL") >= 0 Then Me.ListViewLogsConnect.Items.Add("We do not currently support OLE DB Provider for ODBC", 2) : Exit Sub
+            If myOLEDBconnection.ConnectionString.IndexOf("Provider=MSDASQL") >= 0 Then Me.ListViewLogsConnect.Items.Add("We do not currently support OLE DB Provider for ODBC", 2) : Exit Sub
 
             ' Without persisted security info the string has no password, so OleDbConnection could
             ' not reopen it. Integrated security needs none.
-            If CType(myOLEDBconnection, _Connection).ConnectionString.IndexOf("Persist Security Info=False") >= 0 And CType(myOLEDBconnection, _Connection).ConnectionString.IndexOf("Integrated Security=") < 0 Then Me.ListViewLogsConnect.Items.Add("Please reconnect again and check ""Allow saving password""", 2) : Exit Sub
+            If myOLEDBconnection.ConnectionString.IndexOf("Persist Security Info=False") >= 0 And myOLEDBconnection.ConnectionString.IndexOf("Integrated Security=") < 0 Then Me.ListViewLogsConnect.Items.Add("Please reconnect again and check ""Allow saving password""", 2) : Exit Sub
             ' Only the connection string is kept; the ADO connection is closed below.
-            _connectionOLEDB.ConnectionString = CType(myOLEDBconnection, _Connection).ConnectionString
+            _connectionOLEDB.ConnectionString = myOLEDBconnection.ConnectionString
 
             myDataLink = Nothing
             If Not (myOLEDBconnection Is Nothing) Then
-                If CType(myOLEDBconnection, _Connection).State <> 0 Then CType(myOLEDBconnection, _Connection).Close()
+                If myOLEDBconnection.State <> 0 Then myOLEDBconnection.Close()
                 myOLEDBconnection = Nothing
             End If
-            Dim myDatatable As New DataTable
+            Dim myDatatable As DataTable
             myDatatable = Me.GetTableShema(_connectionOLEDB)
             If Not myDatatable Is Nothing Then
                 Me.TreeViewNameTables.BeginUpdate()
@@ -276,7 +270,7 @@ Public Class Form1
         Finally
             myDataLink = Nothing
             If Not (myOLEDBconnection Is Nothing) Then
-                If CType(myOLEDBconnection, _Connection).State <> 0 Then CType(myOLEDBconnection, _Connection).Close()
+                If myOLEDBconnection.State <> 0 Then myOLEDBconnection.Close()
                 myOLEDBconnection = Nothing
             End If
             Me.TreeViewNameTables.Visible = True
@@ -302,7 +296,7 @@ Public Class Form1
         If dlg.DialogResult = Windows.Forms.DialogResult.Cancel Then RemoveHandler dlg.error_occured, AddressOf Me.handle_error : Exit Sub
         Try
             connectODBC.Open()
-            Dim myDatatable As New DataTable
+            Dim myDatatable As DataTable
             ' The table list comes from the dialog, not from connectODBC; opening it only checks
             ' that the string works.
             myDatatable = dlg.ShemaDB

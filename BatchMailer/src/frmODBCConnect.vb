@@ -24,7 +24,6 @@ Public Class frmODBCConnect
 
     Private myConnectionString As String
     Private myShemaDB As DataTable
-    Private t As DataTable
     Private LanvafenLogin1 As BraviVia.LANVAFENLogin
     Private Sub butOk_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim DbConn As ADODB.Connection
@@ -36,7 +35,6 @@ Public Class frmODBCConnect
                 myConnectionString = "DRIVER={SQL Server};SERVER=" & txtSQLServer.Text & ";UID=" & txtUser.Text & ";" & "PWD=" & txtPassword.Text & ";DATABASE=" & txtSQLDatabase.Text & ";"
             Case "TabPageJet"
                 myConnectionString = "Driver={Microsoft Access Driver (*.mdb)};" & "DBQ=" & txtPathAccess.Text & ";UID=" & txtUser.Text & ";PWD=" & txtPassword.Text
-                t = New DataTable
             Case "TabPageOracle"
                 myConnectionString = "Driver = {Microsoft ODBC for Oracle};" & "Server=" & txtServerOracle.Text & ";uid=" & txtUser.Text & ";pwd=" & txtPassword.Text
 

@@ -106,7 +106,7 @@ Public Class ODBCInfo
             End If
 
             Try
-                ProcessODBCError(Env, CType(Found, Short))
+                ProcessODBCError(Env, Found)
             Catch ex As Exception
                 SQLFreeHandle(SQL_HANDLE_ENV, Env)
                 Env = 0
