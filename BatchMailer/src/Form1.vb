@@ -248,7 +248,7 @@ Public Class Form1
 
             myDataLink = Nothing
             If Not (myOLEDBconnection Is Nothing) Then
-                If myOLEDBconnection.State <> 0 Then myOLEDBconnection.Close()
+                If myOLEDBconnection.State <> ObjectStateEnum.adStateClosed Then myOLEDBconnection.Close()
                 myOLEDBconnection = Nothing
             End If
             Dim myDatatable As DataTable
@@ -270,7 +270,7 @@ Public Class Form1
         Finally
             myDataLink = Nothing
             If Not (myOLEDBconnection Is Nothing) Then
-                If myOLEDBconnection.State <> 0 Then myOLEDBconnection.Close()
+                If myOLEDBconnection.State <> ObjectStateEnum.adStateClosed Then myOLEDBconnection.Close()
                 myOLEDBconnection = Nothing
             End If
             Me.TreeViewNameTables.Visible = True

@@ -61,7 +61,7 @@ Public Class frmODBCConnect
         Finally
             If Not DbConn Is Nothing Then
                 ' ADO reports 0 for a closed connection, so only an opened one is closed here.
-                If DbConn.State <> 0 Then
+                If DbConn.State <> ADODB.ObjectStateEnum.adStateClosed Then
                     DbConn.Close()
                 End If
                 DbConn = Nothing

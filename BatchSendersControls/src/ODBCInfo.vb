@@ -71,12 +71,12 @@ Public Class ODBCInfo
             ProcessODBCError(Env, CType(RetVal, Short))
         Catch ex As Exception
             SQLFreeHandle(SQL_HANDLE_ENV, Env)
-            Env = 0
+            Env = SQL_NULL_HANDLE
             Throw ex
         End Try
 
         ' Found starts as SQL_SUCCESS, so the loop body runs at least once.
-        Found = 0
+        Found = SQL_SUCCESS
         dt = New DataTable("DsnList")
         dt.Columns.Add(New DataColumn("Name"))
         dt.Columns.Add(New DataColumn("Description"))
@@ -109,7 +109,7 @@ Public Class ODBCInfo
                 ProcessODBCError(Env, Found)
             Catch ex As Exception
                 SQLFreeHandle(SQL_HANDLE_ENV, Env)
-                Env = 0
+                Env = SQL_NULL_HANDLE
                 Throw ex
             End Try
 
@@ -130,7 +130,7 @@ Public Class ODBCInfo
 
         GetDsnList = dt
         SQLFreeHandle(SQL_HANDLE_ENV, Env)
-        Env = 0
+        Env = SQL_NULL_HANDLE
 
         dt = Nothing
     End Function
@@ -297,15 +297,15 @@ Public Class ODBCInfo
         SqlState = Space(6)
 
         If RetVal <> SQL_SUCCESS And RetVal <> SQL_SUCCESS_WITH_INFO Then
-            ' Handle type 1 is SQL_HANDLE_ENV, and only diagnostic record 1 is read.
-            RetVal = SQLGetDiagRec(1, Env, 1, SqlState, NativeError, Err, CType(Len(Err), Int16), ErrLen)
+            ' Only diagnostic record 1 is read.
+            RetVal = SQLGetDiagRec(SQL_HANDLE_ENV, Env, 1, SqlState, NativeError, Err, CType(Len(Err), Int16), ErrLen)
 
             If RetVal = SQL_SUCCESS Then
-                Env = 0
+                Env = SQL_NULL_HANDLE
                 Throw New Exception(Err)
             End If
         ElseIf RetVal = SQL_SUCCESS_WITH_INFO Then
-            RetVal = SQLGetDiagRec(1, Env, 1, SqlState, NativeError, Err, CType(Len(Err), Int16), ErrLen)
+            RetVal = SQLGetDiagRec(SQL_HANDLE_ENV, Env, 1, SqlState, NativeError, Err, CType(Len(Err), Int16), ErrLen)
 
             If RetVal = SQL_SUCCESS Then
                 Throw New Exception(Err)
