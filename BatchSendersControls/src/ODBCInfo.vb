@@ -62,7 +62,7 @@ Public Class ODBCInfo
         Dim ProcessStart As Boolean = True
         Dim Found As Short
 
-        Dim rows As DataRow
+        Dim row As DataRow
         Dim dt As DataTable
 
         RetVal = SQLAllocEnv(Env)
@@ -120,11 +120,11 @@ Public Class ODBCInfo
 
             ' Sources with a blank name or a blank description are left out.
             If SNAME.Trim.Length > 0 And SDESC.Trim.Length > 0 Then
-                rows = dt.NewRow
-                rows.Item("Name") = SNAME.Trim
-                rows.Item("Description") = SDESC.Trim()
-                dt.Rows.Add(rows)
-                rows = Nothing
+                row = dt.NewRow
+                row.Item("Name") = SNAME.Trim
+                row.Item("Description") = SDESC.Trim()
+                dt.Rows.Add(row)
+                row = Nothing
             End If
         Loop
 

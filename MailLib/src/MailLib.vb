@@ -887,8 +887,8 @@ Namespace methods
             'add DNS servers if we have any
             If Not _DNSServers Is Nothing Then
 
-                For Each email In _DNSServers
-                    mailer.DNSServers.Add(email, 1, 3)
+                For Each server As String In _DNSServers
+                    mailer.DNSServers.Add(server, 1, 3)
                 Next
 
             End If
